@@ -160,6 +160,7 @@ Module 删除sheet
         '关闭打开的APP，结束excel的进程,要放在Close()后面，不然当前文件无法走到下一步，除非用户手动关闭文件，触发下一步  
         AppXls.Quit()
         GC.SuppressFinalize(FileName)
+        Return 1
     End Function
 
 End Module
