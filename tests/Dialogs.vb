@@ -17,7 +17,10 @@ Module Dialogs
                     ElseIf f.GetType().Name = "DialogForm" And f.Visible Then
                         Dim dialog = f.GetType().GetField("owner", all).GetValue(f)
                         Dim field = Function(name As String) GetType(FileDialog).GetField(name, all).GetValue(dialog)
-                        field("fileNameComboBox").Text = """" & String.Join(""" """, queue.Dequeue()) & """"
+                        Dim files As String() = queue.Dequeue()
+                        field("fileNameComboBox").Text = Path.GetDirectoryName(files(0))
+                        field("openSaveButton").PerformClick()
+                        field("fileNameComboBox").Text = """" & String.Join(""" """, files.Select(AddressOf Path.GetFileName)) & """"
                         field("openSaveButton").PerformClick()
                         Exit For
                     End If
