@@ -35,7 +35,8 @@ Public Class Form1
                 rec = dlg_File.SafeFileNames
                 For i = 0 To rec.Length - 1
                     ListBox1.Items.Add(rec(i))
-                    filePaths = dlg_File.FileNames
+                    ReDim Preserve filePaths(ListBox1.Items.Count - 1)
+                    filePaths(ListBox1.Items.Count - 1) = dlg_File.FileNames(i)
                 Next
             End If
         End If
@@ -44,6 +45,7 @@ Public Class Form1
     '清楚文件'
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ListBox1.Items.Clear()
+        filePaths = Nothing
         MsgBox("文件清除完成")
 
     End Sub
@@ -70,8 +72,8 @@ Public Class Form1
         ' Does nothing if the folder exists. Copies keep only the source file name, so same-named
         ' inputs from different folders map to one output path.
         IO.Directory.CreateDirectory(Application.StartupPath & "\生成文件")
-        ' filePaths holds only the last selection made with Button3 and stays Nothing until one is
-        ' made.
+        ' filePaths holds the full paths of the files in ListBox1 and is Nothing while none is
+        ' chosen.
         For i = 0 To filePaths.Length - 1
             num02 = 删除sheet.WordReplace((filePaths(i)), key, value)
             num += num02
