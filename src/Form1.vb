@@ -96,9 +96,9 @@ Public Class Form1
         value = RichTextBox2.Text
 
         For i = 0 To filePaths.Length - 1
-            ' Replace acts on the whole path and on every match, so folder names change too: key
-            ' "a", value "b" turns "D:\a\a1.xls" into "D:\b\b1.xls".
-            Dim b As String = Replace(filePaths(i), key, value)
+            ' Replace acts on every match in the file name and keeps the folder: key "a", value "b"
+            ' turns "D:\a\a1.xls" into "D:\a\b1.xls".
+            Dim b As String = IO.Path.Combine(IO.Path.GetDirectoryName(filePaths(i)), Replace(IO.Path.GetFileName(filePaths(i)), key, value))
             Rename(filePaths(i), b)
         Next
     End Sub
