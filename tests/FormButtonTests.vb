@@ -1,4 +1,4 @@
-' 选择文件, 清除文件, 清除sheet and 退出, through Form1's own handlers.
+' 选择文件, 清除文件, 清除sheet, 替换文件名 and 退出, through Form1's own handlers.
 Public Class FormButtonTests
     Implements IDisposable
 
@@ -48,6 +48,16 @@ Public Class FormButtonTests
         Assert.Equal({"sheet表名清除完成"}, Answer(AddressOf form.Button5.PerformClick))
         Assert.Equal("", form.RichTextBox1.Text)
         Assert.Equal("盘质量(勿动)", form.RichTextBox2.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RenamingReplacesInTheFileNamesInsideTheirFolder()
+        Dim dir = Directory.CreateDirectory(Path.Combine(folder, "old-dir")).FullName
+        Choose(Path.Combine("old-dir", "old1.xlsx"), Path.Combine("old-dir", "old-old.xls"))
+        form.RichTextBox1.Text = "old"
+        form.RichTextBox2.Text = "new"
+        form.Button6.PerformClick()
+        Assert.Equal({"new-new.xls", "new1.xlsx"}, Directory.GetFiles(dir).Select(AddressOf Path.GetFileName).OrderBy(Function(name) name, StringComparer.Ordinal))
     End Sub
 
     <Fact>
