@@ -9,8 +9,7 @@ Public Class Application
     ' The workbook opened last, of those still open.
     Public ReadOnly Property ActiveWorkbook As Workbook
         Get
-            If Workbooks.Opened.Count = 0 Then Return Nothing
-            Return Workbooks.Opened(Workbooks.Opened.Count - 1)
+            Return Workbooks.Opened.LastOrDefault()
         End Get
     End Property
 
@@ -32,7 +31,6 @@ Public Class Workbooks
     ' Counts from 1, as Excel does.
     Default Public ReadOnly Property Item(Index As Integer) As Workbook
         Get
-            If Index < 1 OrElse Index > Opened.Count Then Throw New COMException("Invalid index.")
             Return Opened(Index - 1)
         End Get
     End Property
