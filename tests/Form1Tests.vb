@@ -1,13 +1,15 @@
-' 选择文件, 清除文件, 清除sheet, 替换文件名 and 退出, through Form1's own handlers.
-Public Class FormButtonTests
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports NPOI.XSSF.UserModel
+
+' Each job through Form1's own handlers, on a form that has loaded as the program starts it.
+Public Class Form1Tests
     Implements IDisposable
 
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly output As String = Path.Combine(Application.StartupPath, "生成文件")
     Private ReadOnly form As New Form1
-
-    Public Sub New()
-        Answer(AddressOf form.Show)
-    End Sub
+    Private ReadOnly shownAtLoad As List(Of String) = Answer(AddressOf form.Show)
 
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Dispose()
@@ -18,15 +20,70 @@ Public Class FormButtonTests
         Return GetType(Form1).GetField("filePaths", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
     End Function
 
-    ' Chooses each given file in a dialog of its own.
+    ' A workbook in its name's format with the two default sheet names and a third sheet "数据"
+    ' holding "keep" in A1.
+    Private Function MakeBook(name As String) As String
+        Dim book As IWorkbook = If(name.EndsWith(".xls"), New HSSFWorkbook, CType(New XSSFWorkbook, IWorkbook))
+        book.CreateSheet("1-桩号点位随机")
+        book.CreateSheet("盘质量(勿动)")
+        book.CreateSheet("数据").CreateRow(0).CreateCell(0).SetCellValue("keep")
+        Dim target = Path.Combine(folder, name)
+        Using stream As New FileStream(target, FileMode.Create)
+            book.Write(stream)
+        End Using
+        Return target
+    End Function
+
+    ' Makes each named workbook and chooses it with 选择文件, in a dialog of its own.
     Private Function Choose(ParamArray names() As String) As String()
-        Dim files = names.Select(Function(name) Path.Combine(folder, name)).ToArray()
+        Dim files = names.Select(AddressOf MakeBook).ToArray()
         For Each file In files
-            IO.File.WriteAllText(file, "")
             Answer(AddressOf form.Button3.PerformClick, CObj({file}))
         Next
         Return files
     End Function
+
+    <Fact>
+    Public Sub LoadWarnsThenShowsTheWindow()
+        Assert.Equal({"请仔细核对所要删除的表格，以免误删！"}, shownAtLoad)
+        Assert.True(form.Visible)
+        Assert.Equal("批量删除sheet", form.Text)
+    End Sub
+
+    <Fact>
+    Public Sub StartDeletesBothNamedSheetsFromEachFileAndCountsThem()
+        Dim files = {MakeBook("a.xlsx"), MakeBook("b.xls")}
+        Dim originals = files.Select(AddressOf File.ReadAllBytes).ToList()
+        Answer(AddressOf form.Button3.PerformClick, CObj(files))
+        Assert.Equal({"已经完成所有的2次替换"}, Answer(AddressOf form.Button1.PerformClick))
+        For i = 0 To 1
+            Dim copy = Path.Combine(output, Path.GetFileName(files(i)))
+            Using stream = File.OpenRead(copy)
+                Dim book = WorkbookFactory.Create(stream)
+                Assert.IsType(If(i = 0, GetType(XSSFWorkbook), GetType(HSSFWorkbook)), book)
+                Assert.Equal(1, book.NumberOfSheets)
+                Assert.Equal("keep", book.GetSheet("数据").GetRow(0).GetCell(0).StringCellValue)
+            End Using
+            File.Delete(copy)
+            Assert.Equal(originals(i), File.ReadAllBytes(files(i)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub WordReplaceMakesNoCopyOfAMissingFileOrWithoutAFirstName()
+        Directory.CreateDirectory(output)
+        Dim missing = Path.Combine(folder, "missing.xlsx")
+        Dim result As Integer
+        Assert.Equal({"未找到" & missing & "文件"}, Answer(Sub() result = 删除sheet.WordReplace(missing, "1-桩号点位随机", "")))
+        Assert.Equal(0, result)
+        Assert.False(File.Exists(Path.Combine(output, "missing.xlsx")))
+
+        Dim given = MakeBook("c.xlsx")
+        Dim original = File.ReadAllBytes(given)
+        Assert.Equal({"未输入sheet表"}, Answer(Sub() 删除sheet.WordReplace(given, "", "盘质量(勿动)")))
+        Assert.False(File.Exists(Path.Combine(output, "c.xlsx")))
+        Assert.Equal(original, File.ReadAllBytes(given))
+    End Sub
 
     <Fact>
     Public Sub ChoosingTwiceKeepsBothChoicesInTheListsOrder()
