@@ -1,7 +1,3 @@
-Imports NPOI.HSSF.UserModel
-Imports NPOI.SS.UserModel
-Imports NPOI.XSSF.UserModel
-
 ' Each job through Form1's own handlers, on a form that has loaded as the program starts it.
 Public Class Form1Tests
     Implements IDisposable
