@@ -1,6 +1,6 @@
 ' Answers the dialogs that the code under test opens, so that no test waits on one: each message
 ' box or open-file dialog takes the next answer (a DialogResult, or the paths to choose), and a
-' message box with no answer left takes OK. Shown holds the text of every message box.
+' message box with no answer left takes OK. It returns the text of every message box shown.
 ' The tests run one at a time, so that each answers only its own dialogs.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
