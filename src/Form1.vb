@@ -129,6 +129,8 @@ Module 删除sheet
             ' Returns 0, and the caller goes on with the next file.
             Exit Function
         End If
+        ' Quit ends Excel, so each file after the first starts it anew.
+        If AppXls Is Nothing Then AppXls = New Excel.Application
         '打开文件  
         AppXls.Workbooks.Open(FileName)
         ' The second name is used only together with a first one; a second name with an empty
@@ -151,6 +153,7 @@ Module 删除sheet
             MsgBox("未输入sheet表")
             AppXls.ActiveWorkbook.Close(True)
             AppXls.Quit()
+            AppXls = Nothing
             GC.SuppressFinalize(FileName)
             Exit Function
         End If
@@ -161,6 +164,7 @@ Module 删除sheet
         CType(AppXls.ActiveWorkbook, Excel.Workbook).Close(True)
         '关闭打开的APP，结束excel的进程,要放在Close()后面，不然当前文件无法走到下一步，除非用户手动关闭文件，触发下一步  
         AppXls.Quit()
+        AppXls = Nothing
         GC.SuppressFinalize(FileName)
         Return 1
     End Function

@@ -74,11 +74,14 @@ Public Class Form1Tests
         Assert.Equal(0, result)
         Assert.False(File.Exists(Path.Combine(output, "missing.xlsx")))
 
-        Dim given = MakeBook("c.xlsx")
-        Dim original = File.ReadAllBytes(given)
-        Assert.Equal({"未输入sheet表"}, Answer(Sub() 删除sheet.WordReplace(given, "", "盘质量(勿动)")))
-        Assert.False(File.Exists(Path.Combine(output, "c.xlsx")))
-        Assert.Equal(original, File.ReadAllBytes(given))
+        Dim given = Choose("c.xlsx", "d.xls")
+        Dim originals = given.Select(AddressOf File.ReadAllBytes).ToList()
+        form.RichTextBox1.Clear()
+        Assert.Equal({"未输入sheet表", "未输入sheet表", "已经完成所有的0次替换"}, Answer(AddressOf form.Button1.PerformClick))
+        For i = 0 To 1
+            Assert.False(File.Exists(Path.Combine(output, Path.GetFileName(given(i)))))
+            Assert.Equal(originals(i), File.ReadAllBytes(given(i)))
+        Next
     End Sub
 
     <Fact>

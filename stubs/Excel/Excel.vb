@@ -13,16 +13,19 @@ Public Class Application
         End Get
     End Property
 
-    ' Closes every open workbook without saving; the object stays usable.
+    ' Closes every open workbook without saving and ends Excel: the object opens no file again.
     Public Sub Quit()
         Workbooks.Opened.Clear()
+        Workbooks.Ended = True
     End Sub
 End Class
 
 Public Class Workbooks
     Friend ReadOnly Opened As New List(Of Workbook)
+    Friend Ended As Boolean
 
     Public Function Open(FileName As String) As Workbook
+        If Ended Then Throw New COMException("The RPC server is unavailable.")
         Dim book As New Workbook(Me, FileName)
         Opened.Add(book)
         Return book
