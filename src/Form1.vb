@@ -133,30 +133,38 @@ Module 删除sheet
         If AppXls Is Nothing Then AppXls = New Excel.Application
         '打开文件  
         AppXls.Workbooks.Open(FileName)
-        ' The second name is used only together with a first one; a second name with an empty
-        ' first falls to the Else branch.
-        If SearchString1 <> "" And SearchString2 = "" Then
-            ' Workbooks(1) is the file just opened only while no other workbook is open in AppXls.
-            AppWokBook = AppXls.Workbooks(1)
-            ' Looking up a sheet by name throws if the workbook has no sheet of that name, and
-            ' nothing here catches it.
-            AppSheet = AppWokBook.Sheets(SearchString1)
-            AppSheet.Delete()
+        Try
+            ' The second name is used only together with a first one; a second name with an empty
+            ' first falls to the Else branch.
+            If SearchString1 <> "" And SearchString2 = "" Then
+                ' Workbooks(1) is the file just opened only while no other workbook is open in AppXls.
+                AppWokBook = AppXls.Workbooks(1)
+                ' Looking up a sheet by name throws if the workbook has no sheet of that name.
+                AppSheet = AppWokBook.Sheets(SearchString1)
+                AppSheet.Delete()
 
-        ElseIf SearchString1 <> "" And SearchString2 <> "" Then
-            AppWokBook = AppXls.Workbooks(1)
-            AppSheet = AppWokBook.Sheets(SearchString1)
-            AppSheet.Delete()
-            AppSheet = AppWokBook.Sheets(SearchString2)
-            AppSheet.Delete()
-        Else
-            MsgBox("未输入sheet表")
-            AppXls.ActiveWorkbook.Close(True)
+            ElseIf SearchString1 <> "" And SearchString2 <> "" Then
+                AppWokBook = AppXls.Workbooks(1)
+                AppSheet = AppWokBook.Sheets(SearchString1)
+                AppSheet.Delete()
+                AppSheet = AppWokBook.Sheets(SearchString2)
+                AppSheet.Delete()
+            Else
+                MsgBox("未输入sheet表")
+                AppXls.ActiveWorkbook.Close(True)
+                AppXls.Quit()
+                AppXls = Nothing
+                GC.SuppressFinalize(FileName)
+                Exit Function
+            End If
+        Catch
+            ' A sheet name that the file lacks: the file is closed unsaved and Excel ended before
+            ' the error goes on, so the next file is not looked up in this one.
+            AppXls.ActiveWorkbook.Close(False)
             AppXls.Quit()
             AppXls = Nothing
-            GC.SuppressFinalize(FileName)
-            Exit Function
-        End If
+            Throw
+        End Try
 
         '将AppWokBook转换成Workbook，然后调用里面的saveas方法，生成到指定的文件夹  
         CType(AppWokBook, Excel.Workbook).SaveAs(Application.StartupPath & "\生成文件\" & System.IO.Path.GetFileName(FileName))

@@ -85,6 +85,24 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub AFileThatLacksANamedSheetIsClosedUnchangedAndTheNextStartWorksOnItsOwnFile()
+        Dim lacking = Choose("a.xlsx")(0)
+        Dim original = File.ReadAllBytes(lacking)
+        form.RichTextBox2.Text = "无此表"
+        Assert.Throws(Of Runtime.InteropServices.COMException)(AddressOf form.Button1.PerformClick)
+        Assert.Equal(original, File.ReadAllBytes(lacking))
+        Answer(AddressOf form.Button4.PerformClick)
+        form.RichTextBox2.Text = "盘质量(勿动)"
+        Choose("b.xls")
+        Assert.Equal({"已经完成所有的1次替换"}, Answer(AddressOf form.Button1.PerformClick))
+        Dim copy = Path.Combine(output, "b.xls")
+        Using stream = File.OpenRead(copy)
+            Assert.Equal(1, WorkbookFactory.Create(stream).NumberOfSheets)
+        End Using
+        File.Delete(copy)
+    End Sub
+
+    <Fact>
     Public Sub ChoosingTwiceKeepsBothChoicesInTheListsOrder()
         Dim files = Choose("b.xlsx", "a.xls")
         Assert.Equal({"b.xlsx", "a.xls"}, form.ListBox1.Items.Cast(Of String))
