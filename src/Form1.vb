@@ -3,7 +3,7 @@ Public Class Form1
     Dim key As String
     Dim value As String
     '获取文件的路径，
-    Dim filePaths() As String
+    Dim filePaths() As String = {}
     Dim num As Integer = 0
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' The returned array includes this process, so an upper bound above 0 means another copy
@@ -45,7 +45,7 @@ Public Class Form1
     '清楚文件'
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ListBox1.Items.Clear()
-        filePaths = Nothing
+        filePaths = {}
         MsgBox("文件清除完成")
 
     End Sub
@@ -72,7 +72,7 @@ Public Class Form1
         ' Does nothing if the folder exists. Copies keep only the source file name, so same-named
         ' inputs from different folders map to one output path.
         IO.Directory.CreateDirectory(Application.StartupPath & "\生成文件")
-        ' filePaths holds the full paths of the files in ListBox1 and is Nothing while none is
+        ' filePaths holds the full paths of the files in ListBox1 and is empty while none is
         ' chosen.
         For i = 0 To filePaths.Length - 1
             num02 = 删除sheet.WordReplace((filePaths(i)), key, value)

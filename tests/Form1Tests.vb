@@ -110,11 +110,15 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ClearingFilesEmptiesTheListAndThePaths()
+    Public Sub StartAndRenameFindNoFileBeforeAChoiceOrAfterClearingFiles()
+        Assert.Equal({"已经完成所有的0次替换"}, Answer(AddressOf form.Button1.PerformClick))
+        form.Button6.PerformClick()
         Choose("a.xlsx")
         Assert.Equal({"文件清除完成"}, Answer(AddressOf form.Button4.PerformClick))
         Assert.Empty(form.ListBox1.Items)
-        Assert.Null(FilePaths())
+        Assert.Empty(FilePaths())
+        Assert.Equal({"已经完成所有的0次替换"}, Answer(AddressOf form.Button1.PerformClick))
+        form.Button6.PerformClick()
     End Sub
 
     <Fact>
