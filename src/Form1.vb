@@ -99,7 +99,8 @@ Public Class Form1
             ' Replace acts on every match in the file name and keeps the folder: key "a", value "b"
             ' turns "D:\a\a1.xls" into "D:\a\b1.xls".
             Dim b As String = IO.Path.Combine(IO.Path.GetDirectoryName(filePaths(i)), Replace(IO.Path.GetFileName(filePaths(i)), key, value))
-            Rename(filePaths(i), b)
+            If b <> filePaths(i) Then Rename(filePaths(i), b)
+            filePaths(i) = b
         Next
     End Sub
 End Class

@@ -131,11 +131,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub RenamingReplacesInTheFileNamesInsideTheirFolder()
         Dim dir = Directory.CreateDirectory(Path.Combine(folder, "old-dir")).FullName
-        Choose(Path.Combine("old-dir", "old1.xlsx"), Path.Combine("old-dir", "old-old.xls"))
+        Choose(Path.Combine("old-dir", "old1.xlsx"), Path.Combine("old-dir", "keep.xlsx"), Path.Combine("old-dir", "old-old.xls"))
         form.RichTextBox1.Text = "old"
         form.RichTextBox2.Text = "new"
         form.Button6.PerformClick()
-        Assert.Equal({"new-new.xls", "new1.xlsx"}, Directory.GetFiles(dir).Select(AddressOf Path.GetFileName).OrderBy(Function(name) name, StringComparer.Ordinal))
+        Assert.Equal({"keep.xlsx", "new-new.xls", "new1.xlsx"}, Directory.GetFiles(dir).Select(AddressOf Path.GetFileName).OrderBy(Function(name) name, StringComparer.Ordinal))
+        Assert.Equal({"new1.xlsx", "keep.xlsx", "new-new.xls"}.Select(Function(name) Path.Combine(dir, name)), FilePaths())
     End Sub
 
     <Fact>
