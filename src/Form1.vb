@@ -74,6 +74,7 @@ Public Class Form1
         IO.Directory.CreateDirectory(Application.StartupPath & "\生成文件")
         ' filePaths holds the full paths of the files in ListBox1 and is empty while none is
         ' chosen.
+        num = 0
         For i = 0 To filePaths.Length - 1
             num02 = 删除sheet.WordReplace((filePaths(i)), key, value)
             num += num02
