@@ -139,7 +139,7 @@ Module 删除sheet
             ' The second name is used only together with a first one; a second name with an empty
             ' first falls to the Else branch.
             If SearchString1 <> "" And SearchString2 = "" Then
-                ' Workbooks(1) is the file just opened only while no other workbook is open in AppXls.
+                ' Workbooks(1) is the file just opened: every run closes its workbook before it ends.
                 AppWokBook = AppXls.Workbooks(1)
                 ' Looking up a sheet by name throws if the workbook has no sheet of that name.
                 AppSheet = AppWokBook.Sheets(SearchString1)
