@@ -76,7 +76,7 @@ Public Class Form1
         ' chosen.
         num = 0
         For i = 0 To filePaths.Length - 1
-            num02 = 删除sheet.WordReplace((filePaths(i)), key, value)
+            num02 = 删除sheet.DeleteSheets((filePaths(i)), key, value)
             num += num02
         Next
         n = num.ToString()
@@ -99,9 +99,9 @@ Public Class Form1
         For i = 0 To filePaths.Length - 1
             ' Replace acts on every match in the file name and keeps the folder: key "a", value "b"
             ' turns "D:\a\a1.xls" into "D:\a\b1.xls".
-            Dim b As String = IO.Path.Combine(IO.Path.GetDirectoryName(filePaths(i)), Replace(IO.Path.GetFileName(filePaths(i)), key, value))
-            If b <> filePaths(i) Then Rename(filePaths(i), b)
-            filePaths(i) = b
+            Dim newPath As String = IO.Path.Combine(IO.Path.GetDirectoryName(filePaths(i)), Replace(IO.Path.GetFileName(filePaths(i)), key, value))
+            If newPath <> filePaths(i) Then Rename(filePaths(i), newPath)
+            filePaths(i) = newPath
         Next
     End Sub
 End Class
@@ -111,7 +111,7 @@ Module 删除sheet
     '打开excel  
     Dim AppXls As Excel.Application
     '对整个excel文件进行操作，打开工作薄  
-    Dim AppWokBook As Excel.Workbook
+    Dim AppWorkBook As Excel.Workbook
     '对单个sheet页进行操作，一个excel可以有多个sheet  
     Dim AppSheet As New Excel.Worksheet
 
@@ -124,7 +124,7 @@ Module 删除sheet
     End Sub
 
     '打开FileName文件，删除指定的sheet表后另存到生成文件夹
-    Function WordReplace(FileName As String, SearchString1 As String, SearchString2 As String) As Integer
+    Function DeleteSheets(FileName As String, SheetName1 As String, SheetName2 As String) As Integer
         '判断文件名是否为空  
         If Dir(FileName, 0) = "" Then
             MsgBox("未找到" + FileName + "文件")
@@ -138,18 +138,18 @@ Module 删除sheet
         Try
             ' The second name is used only together with a first one; a second name with an empty
             ' first falls to the Else branch.
-            If SearchString1 <> "" And SearchString2 = "" Then
+            If SheetName1 <> "" And SheetName2 = "" Then
                 ' Workbooks(1) is the file just opened: every run closes its workbook before it ends.
-                AppWokBook = AppXls.Workbooks(1)
+                AppWorkBook = AppXls.Workbooks(1)
                 ' Looking up a sheet by name throws if the workbook has no sheet of that name.
-                AppSheet = AppWokBook.Sheets(SearchString1)
+                AppSheet = AppWorkBook.Sheets(SheetName1)
                 AppSheet.Delete()
 
-            ElseIf SearchString1 <> "" And SearchString2 <> "" Then
-                AppWokBook = AppXls.Workbooks(1)
-                AppSheet = AppWokBook.Sheets(SearchString1)
+            ElseIf SheetName1 <> "" And SheetName2 <> "" Then
+                AppWorkBook = AppXls.Workbooks(1)
+                AppSheet = AppWorkBook.Sheets(SheetName1)
                 AppSheet.Delete()
-                AppSheet = AppWokBook.Sheets(SearchString2)
+                AppSheet = AppWorkBook.Sheets(SheetName2)
                 AppSheet.Delete()
             Else
                 MsgBox("未输入sheet表")
@@ -169,7 +169,7 @@ Module 删除sheet
         End Try
 
         '将AppWokBook转换成Workbook，然后调用里面的saveas方法，生成到指定的文件夹  
-        CType(AppWokBook, Excel.Workbook).SaveAs(Application.StartupPath & "\生成文件\" & System.IO.Path.GetFileName(FileName))
+        CType(AppWorkBook, Excel.Workbook).SaveAs(Application.StartupPath & "\生成文件\" & System.IO.Path.GetFileName(FileName))
         '退出当前文件
         CType(AppXls.ActiveWorkbook, Excel.Workbook).Close(True)
         '关闭打开的APP，结束excel的进程,要放在Close()后面，不然当前文件无法走到下一步，除非用户手动关闭文件，触发下一步  

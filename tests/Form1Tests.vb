@@ -66,11 +66,11 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub WordReplaceMakesNoCopyOfAMissingFileOrWithoutAFirstName()
+    Public Sub DeleteSheetsMakesNoCopyOfAMissingFileOrWithoutAFirstName()
         Directory.CreateDirectory(output)
         Dim missing = Path.Combine(folder, "missing.xlsx")
         Dim result As Integer
-        Assert.Equal({"未找到" & missing & "文件"}, Answer(Sub() result = 删除sheet.WordReplace(missing, "1-桩号点位随机", "")))
+        Assert.Equal({"未找到" & missing & "文件"}, Answer(Sub() result = 删除sheet.DeleteSheets(missing, "1-桩号点位随机", "")))
         Assert.Equal(0, result)
         Assert.False(File.Exists(Path.Combine(output, "missing.xlsx")))
 
