@@ -31,7 +31,7 @@ Public Class Form1
         If dlg_File.ShowDialog = DialogResult.OK Then
             '文件选择框添加文件'
             If dlg_File.FileName <> "" Then
-                Dim rec(dlg_File.SafeFileNames.Length) As String
+                Dim rec() As String
                 rec = dlg_File.SafeFileNames
                 For i = 0 To rec.Length - 1
                     ListBox1.Items.Add(rec(i))
@@ -67,8 +67,6 @@ Public Class Form1
 
         key = RichTextBox1.Text
         value = RichTextBox2.Text
-        Dim n As Integer
-        Dim num02 As Integer
         ' Does nothing if the folder exists. Copies keep only the source file name, so same-named
         ' inputs from different folders map to one output path.
         IO.Directory.CreateDirectory(Application.StartupPath & "\生成文件")
@@ -76,11 +74,9 @@ Public Class Form1
         ' chosen.
         num = 0
         For i = 0 To filePaths.Length - 1
-            num02 = 删除sheet.DeleteSheets((filePaths(i)), key, value)
-            num += num02
+            num += 删除sheet.DeleteSheets(filePaths(i), key, value)
         Next
-        n = num.ToString()
-        MsgBox("已经完成所有的" & n & "次替换")
+        MsgBox("已经完成所有的" & num & "次替换")
     End Sub
 
     Private Sub Label3_Click(sender As Object, e As EventArgs) Handles Label3.Click
@@ -153,7 +149,7 @@ Module 删除sheet
                 AppSheet.Delete()
             Else
                 MsgBox("未输入sheet表")
-                AppXls.ActiveWorkbook.Close(True)
+                CType(AppXls.ActiveWorkbook, Excel.Workbook).Close(True)
                 AppXls.Quit()
                 AppXls = Nothing
                 GC.SuppressFinalize(FileName)
