@@ -149,7 +149,7 @@ Module 删除sheet
                 AppSheet.Delete()
             Else
                 MsgBox("未输入sheet表")
-                CType(AppXls.ActiveWorkbook, Excel.Workbook).Close(True)
+                AppXls.ActiveWorkbook.Close(True)
                 AppXls.Quit()
                 AppXls = Nothing
                 GC.SuppressFinalize(FileName)
@@ -164,10 +164,10 @@ Module 删除sheet
             Throw
         End Try
 
-        '将AppWokBook转换成Workbook，然后调用里面的saveas方法，生成到指定的文件夹  
-        CType(AppWorkBook, Excel.Workbook).SaveAs(Application.StartupPath & "\生成文件\" & System.IO.Path.GetFileName(FileName))
+        '调用AppWorkBook的saveas方法，生成到指定的文件夹  
+        AppWorkBook.SaveAs(Application.StartupPath & "\生成文件\" & System.IO.Path.GetFileName(FileName))
         '退出当前文件
-        CType(AppXls.ActiveWorkbook, Excel.Workbook).Close(True)
+        AppXls.ActiveWorkbook.Close(True)
         '关闭打开的APP，结束excel的进程,要放在Close()后面，不然当前文件无法走到下一步，除非用户手动关闭文件，触发下一步  
         AppXls.Quit()
         AppXls = Nothing
